@@ -322,7 +322,7 @@ Public Class frmDataspy
             OpenQuery(OleDbFactory.Instance, "Provider=Microsoft.Jet.OLEDB.4.0;Persist Security Info=True; Data Source='" & dataPath & "';")
 
         ElseIf dataPath.ToLower.EndsWith("accdb") Then
-            OpenQuery(OleDbFactory.Instance, "Provider=Microsoft.ACE.OLEDB.12.0;Data Source='" & dataPath & "'")
+            OpenQuery(OleDbFactory.Instance, "Provider=Microsoft.ACE.OLEDB.12.0;Data Source='" & dataPath & "';")
 
         ElseIf dataPath.ToLower.EndsWith("db") Then
             OpenQuery(SQLiteFactory.Instance, "Data Source=" & dataPath)
