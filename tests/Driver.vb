@@ -38,7 +38,7 @@ Friend Class Driver
                 dialog.BeginInvoke(Sub() buttons.First(Function(b) b.Text = "Cancel").PerformClick())
             Else
                 dialog.BeginInvoke(Sub()
-                                       dialog.Controls.OfType(Of ComboBox).First.Text = FileAnswer
+                                       dialog.Controls.OfType(Of ComboBox).First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = FileAnswer
                                        buttons.First(Function(b) b.Text = "Open").PerformClick()
                                    End Sub)
             End If
