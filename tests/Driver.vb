@@ -84,7 +84,9 @@ Friend Class Driver
         For Each cell In cells
             Form.dgvContent.Rows(cell.X).Cells(cell.Y).Selected = True
         Next
-        Form.DGVContextMenuStrip.Show(Form.dgvContent, New Point(20, 20))
+        ' The grid gets WM_CONTEXTMENU, as from the menu key: the menu opens over it with the grid as its source.
+        Dim contextMenuKey = Message.Create(Form.dgvContent.Handle, &H7B, Form.dgvContent.Handle, New IntPtr(-1))
+        GetType(Control).GetMethod("WndProc", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Form.dgvContent, {contextMenuKey})
         item.PerformClick()
         Form.DGVContextMenuStrip.Close()
     End Sub
