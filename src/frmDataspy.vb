@@ -38,6 +38,7 @@ Public Class frmDataspy
                 'Sollte ein Backgroundworker noch aktiv sein soll es nicht zu weiteren Thread kommen
                 If bgwLoad.IsBusy Then
                     MessageBox.Show("Das Programm wertet noch eine vorherige Anfrage aus.")
+                    _Connection.Close()
                     Exit Sub
                 End If
                 'Öffnet einen neuen Storm um die Daten aus der DB auszulesen
@@ -100,7 +101,7 @@ Public Class frmDataspy
                         Try
                             dataAdapter.Fill(_DataTable)
                         Catch ex2 As Exception
-                            MessageBox.Show(dataCommand.CommandText & ": Fehler bei SQL-Statement" & vbNewLine & ex.Message.ToString)
+                            MessageBox.Show(dataCommand.CommandText & ": Fehler bei SQL-Statement" & vbNewLine & ex2.Message.ToString)
                         End Try
                     End Try
                 End If
@@ -243,13 +244,17 @@ Public Class frmDataspy
             ' Each new selection is appended with AND or OR to the earlier conditions.
             If Not String.IsNullOrEmpty(_Filter) Then
                 ' Search joins consecutive selected cells of one column with OR and everything
-                ' else with AND. Exclude always uses AND. Cells A=1, A=2, B='x' give "[A] = 1 OR
-                ' [A] = 2 AND [B] = 'x'".
+                ' else with AND. Exclude always uses AND. Each group stands in parentheses, so
+                ' cells A=1, A=2, B='x' give "([A] = 1 OR [A] = 2) AND ([B] = 'x')".
                 If sender Is tsmiSearch AndAlso i > 0 AndAlso c.OwningColumn Is dgvContent.SelectedCells(i - 1).OwningColumn Then
                     _Filter &= " OR "
+                ElseIf i > 0 Then
+                    _Filter &= ") AND ("
                 Else
-                    _Filter &= " AND "
+                    _Filter &= " AND ("
                 End If
+            Else
+                _Filter = "("
             End If
 
             ' DBNull shows as an empty string, so empty cells are matched with IS NULL.
@@ -295,6 +300,7 @@ Public Class frmDataspy
                 End Select
             End If
         Next
+        _Filter &= ")"
 
         dgvContent.DataSource = Nothing
         ' The filter always runs against the last loaded result in _DataTable, not against the
@@ -322,7 +328,7 @@ Public Class frmDataspy
             OpenQuery(OleDbFactory.Instance, "Provider=Microsoft.Jet.OLEDB.4.0;Persist Security Info=True; Data Source='" & dataPath & "';")
 
         ElseIf dataPath.ToLower.EndsWith("accdb") Then
-            OpenQuery(OleDbFactory.Instance, "Provider=Microsoft.ACE.OLEDB.12.0;Data Source='" & dataPath & "';")
+            OpenQuery(OleDbFactory.Instance, "Provider=Microsoft.ACE.OLEDB.12.0;Data Source='" & dataPath & "'")
 
         ElseIf dataPath.ToLower.EndsWith("db") Then
             OpenQuery(SQLiteFactory.Instance, "Data Source=" & dataPath)
@@ -350,11 +356,14 @@ Public Class frmDataspy
             _Connection.Open()
         Catch ex As DbException
             ' A password error is recognised by the word "kennwort" in the provider message. Open
-            ' is retried once with the entered Jet password, and a second failure propagates.
+            ' is retried once with the entered Jet password. A second failure and any other error
+            ' propagate.
             If ex.Message.ToLower.Contains("kennwort") Then
                 Dim pw = InputBox("Bitte geben Sie das Kennwort ein.")
-                _Connection.ConnectionString += "Jet OLEDB:Database Password=" & pw & ";"
+                _Connection.ConnectionString += ";Jet OLEDB:Database Password=" & pw & ";"
                 _Connection.Open()
+            Else
+                Throw
             End If
         End Try
 

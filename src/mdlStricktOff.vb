@@ -58,6 +58,7 @@ Module mdlStricktOff
                             WSH.Cells(RowNr + 2, ColNr + 1).ColumnWidth = 38.25
                             WSH.Cells(RowNr + 2, ColNr + 1).Select()
                             WSH.Paste()
+                            jpg1.Dispose()
                         End Using
                     Else
                         WSH.Cells(RowNr + 2, ColNr + 1).Value = .Rows(RowNr).Cells(ColNr).FormattedValue.ToString

@@ -80,6 +80,8 @@ Public Class GridTests
             d.ContextMenu(d.Form.tsmiExclude, New Point(1, 0))
             d.ContextMenu(d.Form.tsmiSearch, New Point(0, 1), New Point(1, 1))
             Assert.Equal({"1", "3"}, Ids(d))
+            d.ContextMenu(d.Form.tsmiExclude, New Point(0, 0))
+            Assert.Equal({"3"}, Ids(d))
         End Using
     End Sub
 
