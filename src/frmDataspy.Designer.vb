@@ -39,7 +39,7 @@ Partial Class frmDataspy
         Me.scSelect = New System.Windows.Forms.SplitContainer()
         Me.gbSchema = New System.Windows.Forms.GroupBox()
         Me.lbSchema = New System.Windows.Forms.ListBox()
-        Me.dbTabellen = New System.Windows.Forms.GroupBox()
+        Me.gbTabellen = New System.Windows.Forms.GroupBox()
         Me.lbTable = New System.Windows.Forms.ListBox()
         Me.scContent = New System.Windows.Forms.SplitContainer()
         Me.cbSuche = New System.Windows.Forms.ComboBox()
@@ -57,7 +57,7 @@ Partial Class frmDataspy
         Me.scSelect.Panel2.SuspendLayout()
         Me.scSelect.SuspendLayout()
         Me.gbSchema.SuspendLayout()
-        Me.dbTabellen.SuspendLayout()
+        Me.gbTabellen.SuspendLayout()
         CType(Me.scContent, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.scContent.Panel1.SuspendLayout()
         Me.scContent.Panel2.SuspendLayout()
@@ -177,7 +177,7 @@ Partial Class frmDataspy
         '
         'scSelect.Panel2
         '
-        Me.scSelect.Panel2.Controls.Add(Me.dbTabellen)
+        Me.scSelect.Panel2.Controls.Add(Me.gbTabellen)
         Me.scSelect.Size = New System.Drawing.Size(176, 489)
         Me.scSelect.SplitterDistance = 270
         Me.scSelect.SplitterWidth = 8
@@ -203,16 +203,16 @@ Partial Class frmDataspy
         Me.lbSchema.Size = New System.Drawing.Size(144, 249)
         Me.lbSchema.TabIndex = 1
         '
-        'dbTabellen
+        'gbTabellen
         '
-        Me.dbTabellen.Controls.Add(Me.lbTable)
-        Me.dbTabellen.Dock = System.Windows.Forms.DockStyle.Fill
-        Me.dbTabellen.Location = New System.Drawing.Point(0, 0)
-        Me.dbTabellen.Name = "dbTabellen"
-        Me.dbTabellen.Size = New System.Drawing.Size(176, 489)
-        Me.dbTabellen.TabIndex = 1
-        Me.dbTabellen.TabStop = False
-        Me.dbTabellen.Text = "Tabellen"
+        Me.gbTabellen.Controls.Add(Me.lbTable)
+        Me.gbTabellen.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.gbTabellen.Location = New System.Drawing.Point(0, 0)
+        Me.gbTabellen.Name = "gbTabellen"
+        Me.gbTabellen.Size = New System.Drawing.Size(176, 489)
+        Me.gbTabellen.TabIndex = 1
+        Me.gbTabellen.TabStop = False
+        Me.gbTabellen.Text = "Tabellen"
         '
         'lbTable
         '
@@ -316,7 +316,7 @@ Partial Class frmDataspy
         CType(Me.scSelect, System.ComponentModel.ISupportInitialize).EndInit()
         Me.scSelect.ResumeLayout(False)
         Me.gbSchema.ResumeLayout(False)
-        Me.dbTabellen.ResumeLayout(False)
+        Me.gbTabellen.ResumeLayout(False)
         Me.scContent.Panel1.ResumeLayout(False)
         Me.scContent.Panel2.ResumeLayout(False)
         CType(Me.scContent, System.ComponentModel.ISupportInitialize).EndInit()
@@ -337,7 +337,7 @@ Partial Class frmDataspy
     Friend WithEvents scSelect As System.Windows.Forms.SplitContainer
     Friend WithEvents gbSchema As System.Windows.Forms.GroupBox
     Friend WithEvents lbSchema As System.Windows.Forms.ListBox
-    Friend WithEvents dbTabellen As System.Windows.Forms.GroupBox
+    Friend WithEvents gbTabellen As System.Windows.Forms.GroupBox
     Friend WithEvents lbTable As System.Windows.Forms.ListBox
     Friend WithEvents scContent As System.Windows.Forms.SplitContainer
     Friend WithEvents btnGo As System.Windows.Forms.Button
