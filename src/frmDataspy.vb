@@ -49,7 +49,6 @@ Public Class frmDataspy
             scContent.Panel1Collapsed = True
 
             Dim Selected = _Schemes(lbSchema.SelectedIndex)
-            Dim Message = "Connection.GetSchema(""" & Selected & """)"
             Try
                 _DataTable = _Connection.GetSchema(Selected)
                 dgvContent.DataSource = _DataTable
@@ -74,7 +73,6 @@ Public Class frmDataspy
                    btnGo.Enabled = False
                End Sub)
 
-        _DataTable = TryCast(dgvContent.DataSource, DataTable)
         _DataTable = New DataTable
         Using dataAdapter = _ProviderFactory.CreateDataAdapter()
             Using dataCommand = _ProviderFactory.CreateCommand
@@ -88,7 +86,7 @@ Public Class frmDataspy
                     Try
                         dataAdapter.Fill(_DataTable)
                     Catch ex As Exception
-                        MessageBox.Show(dataCommand.CommandText & ": Fehler bei SQL-Statement" & vbNewLine & ex.Message.ToString)
+                        MessageBox.Show(dataCommand.CommandText & ": Fehler bei SQL-Statement" & vbNewLine & ex.Message)
                     End Try
                 Else
                     ' Backtick quoting is tried first. If Fill throws, the same table gets a
@@ -101,7 +99,7 @@ Public Class frmDataspy
                         Try
                             dataAdapter.Fill(_DataTable)
                         Catch ex2 As Exception
-                            MessageBox.Show(dataCommand.CommandText & ": Fehler bei SQL-Statement" & vbNewLine & ex2.Message.ToString)
+                            MessageBox.Show(dataCommand.CommandText & ": Fehler bei SQL-Statement" & vbNewLine & ex2.Message)
                         End Try
                     End Try
                 End If
